@@ -100,17 +100,16 @@ Public Module Program
       commands(command.EnglishCommandName()) = command
       Console.WriteLine("Registered command " & command.EnglishCommandName() & " " & command.CommandUUID().ToString())
     Next
-    Console.Write("Command: ")
-    Dim line As String = Console.ReadLine()
-    Do While line IsNot Nothing
+    Do
+      Console.Write("Command: ")
+      Dim line As String = Console.ReadLine()
+      If line Is Nothing Then Exit Do
       line = line.Trim()
       If commands.ContainsKey(line) Then
         Console.WriteLine("Command result: " & commands(line).RunCommand(New CommandContext()).ToString())
       ElseIf line <> "" Then
         Console.WriteLine("Unknown command: " & line)
       End If
-      Console.Write("Command: ")
-      line = Console.ReadLine()
     Loop
   End Sub
 End Module
