@@ -13,7 +13,7 @@ Public Class TheSelectByLayerCommand
   End Function
 
   Public Overrides Function RunCommand(ByVal context As RMA.Rhino.IRhinoCommandContext) As RMA.Rhino.IRhinoCommand.result
-    LibraryLoader_ec176d61_19e1_4c47_cd53_da8678001d37.LoadLibraries()
+    LibraryLoader.LoadLibraries()
     Dim script As String
     ' In a Rhino macro, "!" cancels any running command. "-_RunScript" runs the bracketed text as
     ' script without a dialog, so the closing ")" added last must stay.

@@ -4,7 +4,7 @@ Imports System.Runtime.InteropServices.Marshal
 Imports System.Reflection
 
 
-Public Module LibraryLoader_ec176d61_19e1_4c47_cd53_da8678001d37
+Public Module LibraryLoader
   Dim m_Loaded As Boolean = False
   Public Sub LoadLibraries()
     ' Runs at most once per session; later calls return immediately.
